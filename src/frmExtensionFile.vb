@@ -1,0 +1,4 @@
+Public Class frmExtensionFile
+    Inherits Form
+    Public mode As Integer
+End Class
