@@ -4,6 +4,10 @@ Module TDE
     Dim del As Integer
     ' Encrypt or decrypt this file.
     Public Sub CryptFile(ByVal password As String, ByVal in_file As String, ByVal out_file As String, ByVal encrypt As Boolean, ByVal delet As Boolean)
+        If Not My.Computer.FileSystem.FileExists(in_file) Then
+            MsgBox("File not found" & Chr(13) & Chr(10) & in_file, MsgBoxStyle.Critical, "ValvoBex")
+            Exit Sub
+        End If
         Using in_stream As New System.IO.FileStream(in_file, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Using out_stream As New System.IO.FileStream(out_file, System.IO.FileMode.Create, System.IO.FileAccess.Write)
                 ' Make a triple DES service provider.
@@ -83,14 +87,18 @@ Module TDE
                     ' Display the error message box.
                     crypto_transform.Dispose()
                     in_stream.Close()
-                    out_stream.Close()
+                    Try
+                        ' Closing throws again what could not be written, which ex already holds.
+                        out_stream.Close()
+                    Catch
+                    End Try
                     If My.Computer.FileSystem.FileExists(out_file) Then
                         My.Computer.FileSystem.DeleteFile(out_file, _
                                                          UIOption.OnlyErrorDialogs, _
                                                          RecycleOption.DeletePermanently)
                     End If
 
-                    MsgBox("Wrong Password" & Chr(13) & Chr(10) & "Please Enter correct password", MsgBoxStyle.Critical, "ValvoBex")
+                    MsgBox(If(TypeOf ex Is CryptographicException, "Wrong Password" & Chr(13) & Chr(10) & "Please Enter correct password", ex.Message), MsgBoxStyle.Critical, "ValvoBex")
                     frmUnlock.clears = 1
                     Exit Sub
                 End Try

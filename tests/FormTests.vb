@@ -77,4 +77,28 @@ Public Class FormTests
         Assert.True(dialog.Visible)
         dialog.Close()
     End Sub
+
+    <Fact>
+    Public Sub LockThatFailsSaysSoAndKeepsTheOriginal()
+        main.chkDelete.Checked = True
+        main.txtFile.Text = original & ".missing"
+        Assert.Equal(1, Click(main.btnLock))
+        ' A full disk: the locked file leads to /dev/full, and the file outgrows FileStream's buffer.
+        main.txtFile.Text = original
+        File.WriteAllBytes(original, New Byte(9999) {})
+        Process.Start("ln", "-s /dev/full " & original & ".vbex").WaitForExit()
+        Assert.Equal(1, Click(main.btnLock))
+        Assert.Equal(10000, File.ReadAllBytes(original).Length)
+        Assert.False(File.Exists(original & ".vbex"))
+    End Sub
+
+    <Fact>
+    Public Sub UnlockRefusesAFileThatIsNotLocked()
+        Dim notes = Path.ChangeExtension(original, Nothing)
+        File.WriteAllBytes(notes, plain)
+        main.txtFile.Text = notes
+        dialog.Show()
+        Assert.Equal(1, Click(dialog.btnUnlock))
+        Assert.Equal(plain, File.ReadAllBytes(notes))
+    End Sub
 End Class
