@@ -32,9 +32,9 @@ Public Class FormTests
         Return boxes
     End Function
 
-    ' Unlocks the locked file through the frmUnlock dialog; returns how many message boxes it opened.
-    Private Function Unlock(password As String) As Integer
-        main.txtFile.Text = original & ".vbex"
+    ' Unlocks the file through the frmUnlock dialog; returns how many message boxes it opened.
+    Private Function Unlock(file As String, password As String) As Integer
+        main.txtFile.Text = file
         dialog.Show()
         dialog.txtPassword.Text = password
         Return Click(dialog.btnUnlock)
@@ -60,7 +60,7 @@ Public Class FormTests
     Public Sub UnlockGivesBackTheOriginalAndDeletesTheLockedFile()
         main.chkDelete.Checked = True
         Click(main.btnLock)
-        Assert.Equal(1, Unlock("secret"))
+        Assert.Equal(1, Unlock(original & ".vbex", "secret"))
         Assert.Equal(plain, File.ReadAllBytes(original))
         Assert.False(File.Exists(original & ".vbex"))
         Assert.False(dialog.Visible)
@@ -70,7 +70,7 @@ Public Class FormTests
     Public Sub WrongPasswordLeavesNoOutputAndAsksAgain()
         main.chkDelete.Checked = True
         Click(main.btnLock)
-        Assert.Equal(1, Unlock("wrong"))
+        Assert.Equal(1, Unlock(original & ".vbex", "wrong"))
         Assert.False(File.Exists(original))
         Assert.True(File.Exists(original & ".vbex"))
         Assert.Equal("", dialog.txtPassword.Text)
@@ -96,9 +96,7 @@ Public Class FormTests
     Public Sub UnlockRefusesAFileThatIsNotLocked()
         Dim notes = Path.ChangeExtension(original, Nothing)
         File.WriteAllBytes(notes, plain)
-        main.txtFile.Text = notes
-        dialog.Show()
-        Assert.Equal(1, Click(dialog.btnUnlock))
+        Assert.Equal(1, Unlock(notes, "secret"))
         Assert.Equal(plain, File.ReadAllBytes(notes))
     End Sub
 End Class
