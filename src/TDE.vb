@@ -47,8 +47,7 @@ Module TDE
                 salt(11) = 0
                 salt(12) = 0
                 salt(13) = 0
-                Dim arrSale = salt
-                MakeKeyAndIV(password, arrSale, key_size_bits, block_size_bits, key, iv)
+                MakeKeyAndIV(password, salt, key_size_bits, block_size_bits, key, iv)
 
                 ' Make an encryptor or decryptor.
                 Dim crypto_transform As ICryptoTransform
