@@ -1,7 +1,6 @@
 Imports System.Security.Cryptography
 Imports Microsoft.VisualBasic.FileIO
 Module TDE
-    Dim del As Integer
     ' Encrypt or decrypt this file.
     Public Sub CryptFile(ByVal password As String, ByVal in_file As String, ByVal out_file As String, ByVal encrypt As Boolean, ByVal delet As Boolean)
         If Not My.Computer.FileSystem.FileExists(in_file) Then
