@@ -123,9 +123,9 @@ Module TDE
         End If
 
     End Sub
-    Public Sub dele(ByVal ass As String, ByVal assd As String, ByVal aq As Boolean)
-        If My.Computer.FileSystem.FileExists(assd) Then
-            If aq = True Then
+    Public Sub dele(ByVal in_file As String, ByVal out_file As String, ByVal encrypt As Boolean)
+        If My.Computer.FileSystem.FileExists(out_file) Then
+            If encrypt = True Then
                 MsgBox("Your file has been Locked", MsgBoxStyle.Information, "Zenranor Data Encrptor")
                 frmExtensionFile.mode = 0
             Else
@@ -134,7 +134,7 @@ Module TDE
             End If
 
 
-            My.Computer.FileSystem.DeleteFile(ass, _
+            My.Computer.FileSystem.DeleteFile(in_file, _
             UIOption.OnlyErrorDialogs, _
             RecycleOption.DeletePermanently)
         Else
