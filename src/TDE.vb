@@ -4,7 +4,7 @@ Module TDE
     ' Encrypt or decrypt this file.
     Public Sub CryptFile(ByVal password As String, ByVal in_file As String, ByVal out_file As String, ByVal encrypt As Boolean, ByVal delet As Boolean)
         If Not My.Computer.FileSystem.FileExists(in_file) Then
-            MsgBox("File not found" & Chr(13) & Chr(10) & in_file, MsgBoxStyle.Critical, "ValvoBex")
+            MsgBox("File not found" & vbCrLf & in_file, MsgBoxStyle.Critical, "ValvoBex")
             Exit Sub
         End If
         Using in_stream As New System.IO.FileStream(in_file, System.IO.FileMode.Open, System.IO.FileAccess.Read)
@@ -96,7 +96,7 @@ Module TDE
                                                          RecycleOption.DeletePermanently)
                     End If
 
-                    MsgBox(If(TypeOf ex Is CryptographicException, "Wrong Password" & Chr(13) & Chr(10) & "Please Enter correct password", ex.Message), MsgBoxStyle.Critical, "ValvoBex")
+                    MsgBox(If(TypeOf ex Is CryptographicException, "Wrong Password" & vbCrLf & "Please Enter correct password", ex.Message), MsgBoxStyle.Critical, "ValvoBex")
                     frmUnlock.clears = 1
                     Exit Sub
                 End Try
@@ -113,7 +113,7 @@ Module TDE
             dele(in_file, out_file, encrypt)
         Else
             If encrypt Then
-                MsgBox("Your file has been Locked", 64, "ValvoBex")
+                MsgBox("Your file has been Locked", MsgBoxStyle.Information, "ValvoBex")
                 frmExtensionFile.mode = 0
             Else
                 frmExtensionFile.mode = 1
